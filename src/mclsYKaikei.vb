@@ -622,7 +622,7 @@ Public Class mclsYKaikei
         End Try
 
         ''リーダークローズ
-        mdrdMate.Close()
+        If Not mdrdMate Is Nothing Then mdrdMate.Close()
 
     End Function
 
