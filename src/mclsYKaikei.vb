@@ -517,7 +517,7 @@ Public Class mclsYKaikei
         End If
 
         ''リーダークローズ
-        mdrdMate.Close()
+        If Not mdrdMate Is Nothing Then mdrdMate.Close()
 
     End Function
 
@@ -763,7 +763,7 @@ Public Class mclsYKaikei
         End If
 
         ''リーダークローズ
-        mdrdMate.Close()
+        If Not mdrdMate Is Nothing Then mdrdMate.Close()
 
     End Function
 
@@ -808,7 +808,7 @@ Public Class mclsYKaikei
         End If
 
         ''リーダークローズ
-        mdrdMate.Close()
+        If Not mdrdMate Is Nothing Then mdrdMate.Close()
 
     End Function
 
@@ -1908,7 +1908,7 @@ Public Class mclsYKaikei
         End If
 
         ''リーダークローズ
-        mdrdMate.Close()
+        If Not mdrdMate Is Nothing Then mdrdMate.Close()
 
     End Function
     '------------------------------------------------------------------------------------
@@ -2110,7 +2110,7 @@ Public Class mclsYKaikei
         End If
 
         ''リーダークローズ
-        mdrdMate.Close()
+        If Not mdrdMate Is Nothing Then mdrdMate.Close()
 
     End Function
 

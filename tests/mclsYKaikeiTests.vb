@@ -303,6 +303,16 @@ Public Class mclsYKaikeiTests
         Assert.True(objYKaikei.FncYKaikei_Seq_Read_Syori())
         Assert.Equal(100, objYKaikei.gudtMainData.intSyo1_KIN)
 
+        ' テーブルの無い DB: 最初の読み込みが失敗しても例外にならず False
+        Dim objNoTable As New mclsYKaikei
+        Dim intMax As Integer
+        objNoTable.mcnnMate.ConnectionString = "Data Source=:memory:"
+        objNoTable.mcnnMate.Open()
+        Assert.False(objNoTable.FncYkai_SEQ_Check())
+        Assert.False(objNoTable.FncYkai_SUBNo_Check())
+        Assert.False(objNoTable.FncSeq_MaxSubNo_Get_Syori(intMax))
+        Assert.False(objNoTable.FncYKaikei_Seq_Read_Syori())
+
     End Sub
 
     <Fact>
