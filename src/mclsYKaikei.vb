@@ -87,13 +87,13 @@ Public Class mclsYKaikei
 
         ' Reads the highest SUBNO for KAISYA/SEQ. That query has no DELDATE filter, so
         ' soft-deleted revisions count too. If it returns False, intMax keeps its starting 0, no
-        ' rows move, and the new row is still inserted as SUBNO 1.
-        FncSeq_MaxSubNo_Get_Syori(intMax)
+        ' transaction is opened, no rows move and nothing is inserted.
+        Fun1TR_MoveInsert_syori = FncSeq_MaxSubNo_Get_Syori(intMax)
 
         ' This is opened after the maximum is read and before the first move. The shifts and the
         ' new SUBNO 1 insert then commit or roll back together. The maximum itself is read outside
         ' this transaction.
-        mtrnOracle = mcnnMate.BeginTransaction
+        If Fun1TR_MoveInsert_syori = True Then mtrnOracle = mcnnMate.BeginTransaction
 
         '１ＴＲ－MOVE処理（更新）
         For intI = intMax To 1 Step -1
@@ -106,8 +106,8 @@ Public Class mclsYKaikei
             End If
         Next
 
-        ' True here only when every move statement succeeded, or when none ran because intMax was
-        ' 0.
+        ' True here only when the maximum was read and every move statement succeeded, or when
+        ' none ran because intMax was 0.
         If Fun1TR_MoveInsert_syori = True Then
 
             ' After the shift, SUBNO 1 is free, and the new revision always takes it. Because
