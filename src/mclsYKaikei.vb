@@ -639,7 +639,6 @@ Public Class mclsYKaikei
         ' Runs one statement in a transaction of its own and commits it at once. It assigns
         ' mtrnOracle itself, so calling it while another method's transaction is still open would
         ' replace that reference.
-        Dim intRET_Proc As Integer                          '戻り値格納
         Dim exERR As Exception                              '例外が発生した時の処理
 
         FncSQL_Write_Exec = True
@@ -661,7 +660,7 @@ Public Class mclsYKaikei
             mcmdMate.Transaction = mtrnOracle
 
             ''SQL文実行
-            intRET_Proc = mcmdMate.ExecuteNonQuery
+            mcmdMate.ExecuteNonQuery()
 
             ''コミット
             mtrnOracle.Commit()
@@ -691,7 +690,6 @@ Public Class mclsYKaikei
         ' caller must not Commit, and must begin a new transaction before writing again. For
         ' example, if the YKaiSub delete in FncSeq_Delete_Syori fails, the YKaiMain delete that
         ' ran before it is undone as well.
-        Dim intRET_Proc As Integer                          '戻り値格納
         Dim exERR As Exception                              '例外が発生した時の処理
 
         FncSQL_Write_Exec_No = True
@@ -709,7 +707,7 @@ Public Class mclsYKaikei
             mcmdMate.Transaction = mtrnOracle
 
             ''SQL文実行
-            intRET_Proc = mcmdMate.ExecuteNonQuery
+            mcmdMate.ExecuteNonQuery()
 
             'コミットはしない
 
@@ -2132,8 +2130,8 @@ Public Class mclsYKaikei
         ' トランザクションオブジェクトの生成 
         mtrnOracle = mcnnMate.BeginTransaction
 
-        ' A statement that matches no row is not an error: the count in intRET_Proc is not
-        ' checked. An unknown SUBNO therefore still commits, returns True and writes the log.
+        ' A statement that matches no row is not an error: the count ExecuteNonQuery returns is
+        ' not checked. An unknown SUBNO therefore still commits, returns True and writes the log.
         If FncSQL_Write_Exec_No(FncYKaikei_Seq_Update_Main()) = True Then
 
             If FncSQL_Write_Exec_No(FncYKaikei_Seq_Update_Sub()) = True Then
